@@ -36,6 +36,21 @@ Module Module_HDD_Speed
 
     Public MHD_SysTray_Recreate As Integer = 0
 
+    Public PRG_Exit As Boolean = False 'The program is closing: loops and threads stop
+    Public PRG_Loading As Boolean = True 'True until Form_Main_Load ends well
+    Public PRG_Donate As Boolean = False 'A confirmed donation hides the donate strip
+    Public PRG_Donate_Last_State As String = "" 'Last registration check: ""=never asked, E=site not reached, N=no, Y=yes
+
+    Public DAT_Path As String = "" 'Data folder (config, log, screenshots), ends with the path separator
+    Public DAT_Command As Boolean = False 'Started with command-line arguments
+    Public DAT_Autostart As Boolean = False 'Started by the autostart entry
+    Public DAT_Autostart_Arg As String = "-autostart" 'The argument the autostart entry passes
+
+    Public GLB_Timer_CK_count As Integer = 0 'Timer_Update ticks counted
+    Public GLB_Timer_CK_onlyStats As Boolean = False 'Timer_Update only reports stats
+
+    Public WEB_Site_URL As String = "http://www.toolsite.example/"
+
     '+----------------------------------------------------------------------------+
     '| PROGRAM GLOBAL OTHER VARS                                                  |
     '+----------------------------------------------------------------------------+
