@@ -203,7 +203,7 @@ Public Class Form_Stats
         End Try
 
         Try
-            Img.Save(Get_Unique_Filename(DAT_Path & "HDD_Test_" & Strings.Left(HDD_StatDrive, 1) & "_", "png"), ImageFormat.Png)
+            Img.Save(Get_Unique_Filename(DAT_Path & "HDD_Test_" & Strings.Left(HDD_StatDrive, 1).Replace(Path.DirectorySeparatorChar, "_"c) & "_", "png"), ImageFormat.Png)
             MessageBox.Show("Screenshot saved in " & DAT_Path, PRG_Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             Update_LOG("ERROR [Button_SaveStats_Click.Save()] [" & ex.Message & "]")

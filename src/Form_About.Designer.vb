@@ -38,26 +38,24 @@ Partial Class Form_About
         Me.Label_Name.TextAlign = System.Drawing.ContentAlignment.TopCenter
         'LinkLabel_Site
         Me.LinkLabel_Site.LinkColor = System.Drawing.Color.White
-        Me.LinkLabel_Site.Location = New System.Drawing.Point(0, 32)
+        Me.LinkLabel_Site.Location = New System.Drawing.Point(8, 32)
         Me.LinkLabel_Site.Name = "LinkLabel_Site"
-        Me.LinkLabel_Site.Size = New System.Drawing.Size(300, 14)
+        Me.LinkLabel_Site.Size = New System.Drawing.Size(284, 14)
         Me.LinkLabel_Site.TabIndex = 1
-        Me.LinkLabel_Site.TextAlign = System.Drawing.ContentAlignment.TopCenter
         'LinkLabel_Icons
         Me.LinkLabel_Icons.LinkColor = System.Drawing.Color.Silver
-        Me.LinkLabel_Icons.Location = New System.Drawing.Point(0, 56)
+        Me.LinkLabel_Icons.Location = New System.Drawing.Point(8, 56)
         Me.LinkLabel_Icons.Name = "LinkLabel_Icons"
-        Me.LinkLabel_Icons.Size = New System.Drawing.Size(300, 14)
+        Me.LinkLabel_Icons.Size = New System.Drawing.Size(284, 14)
         Me.LinkLabel_Icons.TabIndex = 2
-        Me.LinkLabel_Icons.TextAlign = System.Drawing.ContentAlignment.TopCenter
         'LinkLabel_Icons2
         Me.LinkLabel_Icons2.LinkColor = System.Drawing.Color.Silver
-        Me.LinkLabel_Icons2.Location = New System.Drawing.Point(0, 72)
+        Me.LinkLabel_Icons2.Location = New System.Drawing.Point(8, 72)
         Me.LinkLabel_Icons2.Name = "LinkLabel_Icons2"
-        Me.LinkLabel_Icons2.Size = New System.Drawing.Size(300, 14)
+        Me.LinkLabel_Icons2.Size = New System.Drawing.Size(284, 14)
         Me.LinkLabel_Icons2.TabIndex = 3
-        Me.LinkLabel_Icons2.TextAlign = System.Drawing.ContentAlignment.TopCenter
         'Button_Close
+        Me.Button_Close.BackColor = System.Drawing.SystemColors.Control
         Me.Button_Close.Cursor = System.Windows.Forms.Cursors.Hand
         Me.Button_Close.Location = New System.Drawing.Point(112, 96)
         Me.Button_Close.Name = "Button_Close"

@@ -41,13 +41,13 @@ Partial Class Form_Donate
         Me.LinkLabel_Donate.Size = New System.Drawing.Size(292, 14)
         Me.LinkLabel_Donate.TabIndex = 1
         Me.LinkLabel_Donate.Text = "Make a donation"
-        Me.LinkLabel_Donate.TextAlign = System.Drawing.ContentAlignment.TopCenter
         'TextBox_Code
         Me.TextBox_Code.Location = New System.Drawing.Point(4, 80)
         Me.TextBox_Code.Name = "TextBox_Code"
         Me.TextBox_Code.Size = New System.Drawing.Size(210, 20)
         Me.TextBox_Code.TabIndex = 2
         'Button_Register
+        Me.Button_Register.BackColor = System.Drawing.SystemColors.Control
         Me.Button_Register.Cursor = System.Windows.Forms.Cursors.Hand
         Me.Button_Register.Location = New System.Drawing.Point(221, 78)
         Me.Button_Register.Name = "Button_Register"

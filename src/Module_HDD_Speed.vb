@@ -152,9 +152,9 @@ Module Module_HDD_Speed
                 ' The count uses the string length, which equals the byte count because "0" is one
                 ' byte in the default code page.
                 fs.Write(System.Text.Encoding.Default.GetBytes(buffString), 0, buffString.Length) 'Write the big block
-                ' Flushing every block together with WriteThrough makes each block's time include
-                ' the disk write.
-                fs.Flush()
+                ' Flushing every block to the disk makes each block's time include the disk write,
+                ' also where WriteThrough is not honoured (Mono).
+                fs.Flush(True)
 
                 'Calculate the percent status
                 HDD_SpeedTest_Status = Math.Floor((((cpos * 100) / HDD_SpeedTest_Size)))
