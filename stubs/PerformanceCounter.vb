@@ -23,7 +23,7 @@ Namespace Global.System.Diagnostics
                 Select Case CounterName
                     Case "Disk Read Bytes/sec" : my_Field = 5
                     Case "Disk Write Bytes/sec" : my_Field = 9
-                    Case Else : Throw New InvalidOperationException("Counter is not single instance, an instance name needs to be specified.")
+                    Case Else : Throw New InvalidOperationException("Counter '" & CounterName & "' does not exist in the specified Category.")
                 End Select
                 Dim my_Device As String = ""
                 For Each my_Line As String In IO.File.ReadAllLines("/proc/mounts")

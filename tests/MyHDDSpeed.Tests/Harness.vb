@@ -85,6 +85,12 @@ Friend Module Harness
         Return On_UI(Function() My_HDD_Speed.My.MyProject.Forms)
     End Function
 
+    ' Opens the first drive's statistics window, as a click on its row's icon does.
+    Function Open_Stats() As Form_Stats
+        On_UI(Sub() Fire(PRV_PCounter(0).pStats, "OnMouseClick", Left_Click()))
+        Return Program_Forms().Form_Stats
+    End Function
+
     ' Keeps the drive busy with written blocks until the condition holds.
     Sub Write_Until(ByVal my_Condition As Func(Of Boolean))
         Dim my_File As String = Path.Combine(Path.GetTempPath(), "myhddspeed-test.bin")
@@ -134,8 +140,8 @@ Public MustInherit Class ProgramTest
 
     Protected Sub New()
         Init()
-        For Each my_File As String In {"myhddspeed.cfg", "myhddspeed.log"}
-            File.Delete(DAT_Path & my_File)
+        For Each my_File As String In Directory.GetFiles(DAT_Path, "myhddspeed.*").Concat(Directory.GetFiles(DAT_Path, "HDD_Test_*.png"))
+            File.Delete(my_File)
         Next
         Publish("#myhddspeed.ver:2.30|##myhddspeed.upd:http://www.toolsite.example/download.html|#")
         Out.GetStringBuilder().Clear()

@@ -61,11 +61,9 @@ Public Class JobTests
     <Fact>
     Public Sub Job05_Minimize_to_systray_and_back()
         Start_Program()
-        Dim stats As Form_Stats = Program_Forms().Form_Stats
-        On_UI(Sub()
-                  Fire(PRV_PCounter(0).pStats, "OnMouseClick", Left_Click())
-                  Main.TSM_Hide.PerformClick()
-              End Sub)
+        Dim stats As Form_Stats = Open_Stats()
+        Assert.True(stats.Visible)
+        On_UI(Sub() Main.TSM_Hide.PerformClick())
         Assert.False(Main.FRM_Visible)
         Assert.False(stats.Visible)
         Assert.Equal("Y", Config_Read("minimizedTray"))
@@ -85,6 +83,7 @@ Public Class JobTests
     <Fact>
     Public Sub Job06_Autostart_adds_and_removes_the_Run_entry()
         Dim run As String = "HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run"
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").DeleteValue(PRG_Name, False)
         Start_Program()
         Assert.False(Main.TSM_Autostart.Checked)
         On_UI(Sub() Main.TSM_Autostart.PerformClick())
@@ -120,8 +119,8 @@ Public Class JobTests
         Start_Program()
         Main.BeginInvoke(Sub() Main.TSM_Update.PerformClick())
         Assert.Contains("2.31", Answer(DialogResult.OK))
-        Wait_For(Function() Out.ToString.Contains("open http://www.toolsite.example/download.html"))
-        Assert.True(Main.Timer_Close.Enabled)
+        Wait_For(Function() Main.Timer_Close.Enabled)
+        Assert.Contains("open http://www.toolsite.example/download.html", Out.ToString)
         Assert.True(Ended())
         Assert.True(PRG_Exit)
     End Sub
@@ -199,8 +198,7 @@ Public Class JobTests
     <Fact>
     Public Sub Job13_Statistics_window_follows_the_drive()
         Start_Program()
-        On_UI(Sub() Fire(PRV_PCounter(0).pStats, "OnMouseClick", Left_Click()))
-        Dim stats As Form_Stats = Program_Forms().Form_Stats
+        Dim stats As Form_Stats = Open_Stats()
         Assert.True(stats.Visible)
         Assert.Equal("Drive: / [" & PRV_PCounter(0).pDiskLabel & "]", stats.Label_Drive.Text)
         Write_Until(Function() Not stats.Label_W_SpeedMax.Text.StartsWith("0 ") AndAlso Not stats.Label_W_SpeedAverage.Text.StartsWith("0 "))
@@ -212,8 +210,7 @@ Public Class JobTests
     <Fact>
     Public Sub Job14_Reset_read_and_write_statistics()
         Start_Program()
-        On_UI(Sub() Fire(PRV_PCounter(0).pStats, "OnMouseClick", Left_Click()))
-        Dim stats As Form_Stats = Program_Forms().Form_Stats
+        Dim stats As Form_Stats = Open_Stats()
         Write_Until(Function() PRV_PCounter(0).sW_MaxSpeed > 0)
         On_UI(Sub()
                   PRV_PCounter(0).sR_MaxSpeed = 1000
@@ -233,14 +230,14 @@ Public Class JobTests
         HDD_SpeedTest_Size = 3 * HDD_SpeedTest_Buffer
         Try
             Start_Program()
-            On_UI(Sub() Fire(PRV_PCounter(0).pStats, "OnMouseClick", Left_Click()))
-            Dim stats As Form_Stats = Program_Forms().Form_Stats
+            Dim stats As Form_Stats = Open_Stats()
             Main.BeginInvoke(Sub() stats.Button_SpeedTest.PerformClick())
             Assert.Contains("This test will write 1GB of data on drive /", Answer(DialogResult.Yes))
             Dim result As String = Answer(DialogResult.No)
             Assert.Contains("Test completed!", result)
             Assert.DoesNotContain("write speed: 0 KB/s", result)
-            Wait_For(Function() stats.Button_SpeedTest.Enabled)
+            Wait_For(Function() stats.Label_W_SpeedAverage.Location = New Point(109, 88))
+            Assert.True(stats.Button_SpeedTest.Enabled)
             Assert.Equal("Test Hard Drive speed", stats.Button_SpeedTest.Text)
             Assert.Equal(500, Main.Timer_SPEED.Interval)
             Assert.Equal(PRV_PCounter(0).sW_AverageSpeed * 1024, PRV_PCounter(0).sW_MaxSpeed)
@@ -252,8 +249,7 @@ Public Class JobTests
     <Fact>
     Public Sub Job16_Save_stats_writes_a_new_screenshot()
         Start_Program()
-        On_UI(Sub() Fire(PRV_PCounter(0).pStats, "OnMouseClick", Left_Click()))
-        Dim stats As Form_Stats = Program_Forms().Form_Stats
+        Dim stats As Form_Stats = Open_Stats()
         Dim before As Integer = Directory.GetFiles(DAT_Path, "HDD_Test_*.png").Length
         For i As Integer = 1 To 2
             Main.BeginInvoke(Sub() stats.Button_SaveStats.PerformClick())
@@ -269,8 +265,7 @@ Public Class JobTests
     <Fact>
     Public Sub Job17_Stats_window_site_link_opens_the_site()
         Start_Program()
-        On_UI(Sub() Fire(PRV_PCounter(0).pStats, "OnMouseClick", Left_Click()))
-        Dim stats As Form_Stats = Program_Forms().Form_Stats
+        Dim stats As Form_Stats = Open_Stats()
         On_UI(Sub() Fire(stats.Label_URL, "OnClick", EventArgs.Empty))
         Assert.Contains("open http://www.toolsite.example/" & vbLf, Out.ToString)
         Assert.True(Main.Visible)

@@ -106,16 +106,15 @@ Public Class RuleTests
         Directory.CreateDirectory(blocker)
         Try
             Start_Program()
-            On_UI(Sub() Fire(PRV_PCounter(0).pStats, "OnMouseClick", Left_Click()))
-            Dim stats As Form_Stats = Program_Forms().Form_Stats
+            Dim stats As Form_Stats = Open_Stats()
             Main.BeginInvoke(Sub() stats.Button_SpeedTest.PerformClick())
             Answer(DialogResult.Yes)
             Assert.Contains("ERROR [HDD_SpeedTest (/)]", Answer(DialogResult.OK))
-            Wait_For(Function() stats.Button_SpeedTest.Enabled)
+            Wait_For(Function() stats.Label_W_SpeedAverage.Location = New Point(109, 88))
+            Assert.True(stats.Button_SpeedTest.Enabled)
+            Assert.True(stats.Label_W_SpeedMax.Visible)
             Assert.Equal("E", HDD_SpeedTest_Type)
             Assert.Null(Dialog())
-            Assert.True(stats.Label_W_SpeedMax.Visible)
-            Assert.Equal(New Point(109, 88), stats.Label_W_SpeedAverage.Location)
         Finally
             Directory.Delete(blocker)
         End Try
