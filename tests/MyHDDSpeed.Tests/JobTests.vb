@@ -40,19 +40,19 @@ Public Class JobTests
         Start_Program()
         On_UI(Sub()
                   Cursor.Position = New Point(300, 300)
-                  Raise(Main, "Form_Main_MouseDown", PRV_PCounter(0).pLabelR, Left_Click())
+                  Fire(PRV_PCounter(0).pLabelR, "OnMouseDown", Left_Click())
                   Cursor.Position = New Point(350, 320)
               End Sub)
-        Dim start As Drawing.Point = Main.Location
+        Dim start As Point = Main.Location
         Wait_For(Function() Main.Location <> start)
-        On_UI(Sub() Raise(Main, "Form_Main_MouseUp", PRV_PCounter(0).pLabelR, Left_Click()))
+        On_UI(Sub() Fire(PRV_PCounter(0).pLabelR, "OnMouseUp", Left_Click()))
         Assert.Equal(start.X + 50, Main.Location.X)
         Assert.Equal(Main.Location.X.ToString, Config_Read("positionX"))
         Assert.Equal(Main.Location.Y.ToString, Config_Read("positionY"))
 
         On_UI(Sub()
                   Main.TSM_Lock.PerformClick()
-                  Raise(Main, "Form_Main_MouseDown", Main, Left_Click())
+                  Fire(Main, "OnMouseDown", Left_Click())
               End Sub)
         Assert.Equal("Y", Config_Read("lockPosition"))
         Assert.False(Main.Timer_POS.Enabled)
