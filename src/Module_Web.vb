@@ -31,18 +31,19 @@ Module Module_Web
 
     Function WEB_CheckUpdate(ByVal my_Silent As Boolean, ByVal my_NotifyIcon As NotifyIcon) As Boolean
         Dim my_Data, my_Version As String
+        Dim my_Newer As Boolean
         Try
             my_Data = WEB_Read(WEB_Site_URL & PRG_KEY_DataFile)
             my_Version = WEB_Get_Value(my_Data, PRG_KEY_Version)
             If my_Version = "" Then Throw New Exception("no version published")
-            If New Version(my_Version) <= New Version(PRG_Version) Then my_Data = ""
+            my_Newer = New Version(my_Version) > New Version(PRG_Version)
         Catch ex As Exception
             Update_LOG("ERROR [WEB_CheckUpdate()] [" & ex.Message & "]", False, "", False)
             If Not my_Silent Then my_MsgBox("Unable to check for updates, please try again later." & vbNewLine & vbNewLine & ex.Message, MessageBoxIcon.Exclamation, False)
             Return False
         End Try
 
-        If my_Data <> "" Then
+        If my_Newer Then
             '--- NEWER VERSION PUBLISHED
             If my_MsgBox("A new version of " & PRG_Name & " is available: " & my_Version & vbNewLine & vbNewLine & _
                          "Press OK to open the download page. " & PRG_Name & " will close in 10 seconds for the installation.", MessageBoxIcon.Information, True) = DialogResult.OK Then
