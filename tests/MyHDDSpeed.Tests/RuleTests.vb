@@ -36,7 +36,7 @@ Public Class RuleTests
         For i As Integer = 1 To 20
             If program.WaitForExit(1500) Then Exit For
             ' The newest window of that name is the other program's dialog.
-            Run("sh", "-c ""xdotool key --window $(xdotool search --name '^My HDD Speed$' | sort -n | tail -1) Return""").WaitForExit()
+            Run("sh", "-c ""xdotool key --window $(xdotool search --name '^" & PRG_Name & "$' | sort -n | tail -1) Return""").WaitForExit()
         Next
         Assert.True(program.HasExited)
         Assert.Contains("open http://support.microsoft.com/kb/300956" & vbLf & "open http://technet.microsoft.com/en-us/library/cc784382%28WS.10%29.aspx", output.Result)
