@@ -25,15 +25,24 @@ Namespace Global.System.Diagnostics
                     Case "Disk Write Bytes/sec" : my_Field = 9
                     Case Else : Throw New InvalidOperationException("Counter '" & CounterName & "' does not exist in the specified Category.")
                 End Select
-                Dim my_Device As String = ""
-                For Each my_Line As String In IO.File.ReadAllLines("/proc/mounts")
-                    Dim my_Mount() As String = my_Line.Split(" "c)
-                    If my_Mount.Length > 1 AndAlso my_Mount(1) = InstanceName Then my_Device = IO.Path.GetFileName(my_Mount(0))
-                Next
+                Dim my_Stats As New Dictionary(Of String, String())
                 For Each my_Line As String In IO.File.ReadAllLines("/proc/diskstats")
                     Dim my_Stat() As String = my_Line.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-                    If my_Device <> "" AndAlso my_Stat.Length > 9 AndAlso my_Stat(2) = my_Device Then Return Long.Parse(my_Stat(my_Field)) * 512
+                    If my_Stat.Length > 9 Then my_Stats(my_Stat(2)) = my_Stat
                 Next
+                ' The program names a drive by the first two characters of its name, as "C:" on
+                ' Windows, so "/m" for /mnt/d2: the drive is the mount point equal to the instance,
+                ' else the first that begins with it, ignoring case. A mount with no figures (tmpfs) is passed over.
+                Dim my_Found() As String = Nothing
+                For Each my_Line As String In IO.File.ReadAllLines("/proc/mounts")
+                    Dim my_Mount() As String = my_Line.Split(" "c)
+                    Dim my_Stat() As String = Nothing
+                    If my_Mount.Length > 1 AndAlso my_Stats.TryGetValue(IO.Path.GetFileName(my_Mount(0)), my_Stat) Then
+                        If String.Equals(my_Mount(1), InstanceName, StringComparison.OrdinalIgnoreCase) Then Return Long.Parse(my_Stat(my_Field)) * 512
+                        If my_Found Is Nothing AndAlso my_Mount(1).StartsWith(InstanceName, StringComparison.OrdinalIgnoreCase) Then my_Found = my_Stat
+                    End If
+                Next
+                If my_Found IsNot Nothing Then Return Long.Parse(my_Found(my_Field)) * 512
                 Throw New InvalidOperationException("Instance '" & InstanceName & "' does not exist in the specified Category.")
             End Get
         End Property

@@ -106,6 +106,25 @@ Friend Module Harness
         File.Delete(my_File)
     End Sub
 
+    ' Starts a system program, past the program's stand-in for Process (stubs/Process.vb).
+    Function Run(ByVal my_File As String, ByVal my_Args As String) As Object
+        Dim my_Info As New ProcessStartInfo(my_File, my_Args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Return GetType(Uri).Assembly.GetType("System.Diagnostics.Process").GetMethod("Start", New Type() {GetType(ProcessStartInfo)}).Invoke(Nothing, New Object() {my_Info})
+    End Function
+
+    ' Binds the temporary folder onto a new folder under /mnt, a second fixed drive while the action runs.
+    Sub With_Second_Drive(ByVal my_Action As Action)
+        Dim my_Drive As String = "/mnt/myhddspeed-drive"
+        Directory.CreateDirectory(my_Drive)
+        Run("mount", "--bind " & Path.GetTempPath() & " " & my_Drive).WaitForExit()
+        Try
+            my_Action()
+        Finally
+            Run("umount", my_Drive).WaitForExit()
+            Directory.Delete(my_Drive)
+        End Try
+    End Sub
+
     Function Dialog() As Form
         Try
             Return Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)

@@ -8,9 +8,12 @@ Public Class JobTests
     Public Sub Job01_Start_lists_each_fixed_drive_and_restores_position()
         Config_Save("positionX", "100")
         Config_Save("positionY", "50")
-        Start_Program()
+        With_Second_Drive(Sub()
+                              Start_Program()
+                              Assert.Equal(2, PRV_PCounter.Length)
+                              Assert.Equal("/M", PRV_PCounter(1).pDisk)
+                          End Sub)
         Assert.Equal(New Point(100, 50), Main.Location)
-        Assert.Equal(1, PRV_PCounter.Length)
         Assert.Equal("/", PRV_PCounter(0).pLabelD.Text)
         Assert.True(Main.NotifyIcon_HDD.Visible)
         Assert.True(Main.FRM_Visible)
@@ -18,9 +21,12 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job02_Live_speeds_and_arrows_follow_the_drive()
-        Start_Program()
-        Write_Until(Function() PRV_PCounter(0).pImageW.Image Is Main.PB_Arrow_Right.Image AndAlso PRV_PCounter(0).pLabelW.Text.EndsWith(" KB/s") AndAlso PRV_PCounter(0).pLabelW.Text <> "0 KB/s")
-        Wait_For(Function() PRV_PCounter(0).pImageR.Image Is Main.PB_Arrow_Left_BW.Image AndAlso PRV_PCounter(0).pLabelR.Text = "0 KB/s")
+        With_Second_Drive(Sub()
+                              Start_Program()
+                              Write_Until(Function() PRV_PCounter(0).pImageW.Image Is Main.PB_Arrow_Right.Image AndAlso PRV_PCounter(0).pLabelW.Text.EndsWith(" KB/s") AndAlso PRV_PCounter(0).pLabelW.Text <> "0 KB/s")
+                              Wait_For(Function() PRV_PCounter(0).pImageR.Image Is Main.PB_Arrow_Left_BW.Image AndAlso PRV_PCounter(0).pLabelR.Text = "0 KB/s")
+                              Assert.EndsWith(" KB/s", PRV_PCounter(1).pLabelW.Text)
+                          End Sub)
     End Sub
 
     <Fact>

@@ -9,11 +9,6 @@ Public Class RuleTests
     Private Shared Function seteuid(ByVal uid As Integer) As Integer
     End Function
 
-    Private Shared Function Run(ByVal my_File As String, ByVal my_Args As String) As Object
-        Dim my_Info As New ProcessStartInfo(my_File, my_Args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Return GetType(Uri).Assembly.GetType("System.Diagnostics.Process").GetMethod("Start", New Type() {GetType(ProcessStartInfo)}).Invoke(Nothing, New Object() {my_Info})
-    End Function
-
     <Fact>
     Public Sub Job18_Not_an_administrator_is_told_and_closed()
         Assert.NotEqual(Rectangle.Empty, Screen.PrimaryScreen.Bounds)
