@@ -32,7 +32,8 @@ Namespace Global.System.Diagnostics
                 Next
                 ' The program names a drive by the first two characters of its name, as "C:" on
                 ' Windows, so "/m" for /mnt/d2: the drive is the mount point equal to the instance,
-                ' else the first that begins with it, ignoring case. A mount with no figures (tmpfs) is passed over.
+                ' else the first that begins with it, ignoring case. A mount with no figures
+                ' (a tmpfs) is passed over.
                 Dim my_Found() As String = Nothing
                 For Each my_Line As String In IO.File.ReadAllLines("/proc/mounts")
                     Dim my_Mount() As String = my_Line.Split(" "c)
