@@ -44,7 +44,7 @@ Public Class Form_Stats
             MessageBox.Show("Not enough free disk space on drive " & HDD_StatDrive & " !" & vbCrLf & vbCrLf & _
                             "This test need to write 1GB of data.", _
                             PRG_Name, _
-                            MessageBoxButtons.YesNo, _
+                            MessageBoxButtons.OK, _
                             MessageBoxIcon.Exclamation)
             Exit Sub
         End If
@@ -199,7 +199,10 @@ Public Class Form_Stats
             g.CopyFromScreen(MyLocation, New Point(0, 0), New Size(Me.Width, Me.Height))
         Catch ex As Exception
             Update_LOG("ERROR [Button_SaveStats_Click.CopyFromScreen()] [" & ex.Message & "]")
+            Img.Dispose()
             Exit Sub
+        Finally
+            g.Dispose()
         End Try
 
         Try
@@ -208,6 +211,8 @@ Public Class Form_Stats
         Catch ex As Exception
             Update_LOG("ERROR [Button_SaveStats_Click.Save()] [" & ex.Message & "]")
             Exit Sub
+        Finally
+            Img.Dispose()
         End Try
 
     End Sub
