@@ -129,8 +129,9 @@ Public Class Form_Main
     Public Sub Donate_Set()
 
         ' This is a forced rebuild, so the donate strip is shown or hidden and the drive rows move
-        ' to match.
-        initDrives(True)
+        ' to match. If no drive is left, initDrives has already told the user, and the application
+        ' closes.
+        If initDrives(True) = False Then Application.Exit()
 
     End Sub
 
@@ -354,6 +355,9 @@ Public Class Form_Main
                                 my_str.pLabelLine = Nothing
                             End If
 
+                            If my_str.pCounterR IsNot Nothing Then my_str.pCounterR.Dispose()
+                            If my_str.pCounterW IsNot Nothing Then my_str.pCounterW.Dispose()
+
                             If my_str.pTSMenu IsNot Nothing Then
                                 my_str.pTSMenu.Dispose()
                                 my_str.pTSMenu = Nothing
@@ -428,6 +432,8 @@ Public Class Form_Main
                         ' my_ERR, which the text matching below depends on.
                         Dim t1 As Long = mcounterR.RawValue()
                         Dim t2 As Long = mcounterW.RawValue()
+                        mcounterR.Dispose()
+                        mcounterW.Dispose()
 
                         ' The array grows only after the counters have answered, so failed drives
                         ' leave no gap. If no drive succeeds, it stays the single empty slot from
@@ -724,6 +730,9 @@ Public Class Form_Main
                 If PRV_PCounter(icount).pCounterR IsNot Nothing Then
 
                     Dim my_myCount As Integer = icount
+                    ' A counter that throws counts as idle, so no other drive's sample is reused.
+                    perfvalue = 0
+                    perfWvalue = 0
 
                     Try
 
@@ -993,7 +1002,7 @@ Public Class Form_Main
     '-------------------------------------------------------------------------------------------
     Private Sub TSM_Rescan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSM_Rescan.Click
 
-        initDrives(True)
+        If initDrives(True) = False Then Application.Exit()
 
     End Sub
 

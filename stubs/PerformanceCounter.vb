@@ -59,6 +59,10 @@ Namespace Global.System.Diagnostics
             Return my_Value
         End Function
 
+        ' Holds no handle, so there is nothing to release.
+        Public Sub Dispose()
+        End Sub
+
     End Class
 
 End Namespace
