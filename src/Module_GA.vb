@@ -55,6 +55,8 @@ Module Module_GA
                 gaThread = New Thread(AddressOf GA_Thread)
                 gaThread.Priority = ThreadPriority.Normal
                 gaThread.Start(hitURL)
+                'Increment Active Threads Count here, so the next call's check already sees it
+                Interlocked.Increment(GA_Active_Threads)
 
             Catch ex As Exception
                 Update_LOG("[ERROR] GA_Send.Thread(" & my_Page & "): " & ex.Message, False, "", False)
@@ -123,8 +125,6 @@ Module Module_GA
         'Send the hit to the web site
         Try
             Dim my_Retry As Integer = 0
-            'Increment Active Threads Count
-            GA_Active_Threads += 1
             Do
                 If PRG_Exit Then Exit Sub
                 my_Retry += 1
@@ -143,6 +143,8 @@ Module Module_GA
                         'Proxy authentication
                         Exit Do
                     End If
+                Finally
+                    webClient.Dispose()
                 End Try
                 'If we get something, exit do
                 If Not byteToDownload Is Nothing Then
@@ -155,11 +157,11 @@ Module Module_GA
                 System.Windows.Forms.Application.DoEvents()
             Loop
             'Decrement Active Threads Count
-            GA_Active_Threads -= 1
+            Interlocked.Decrement(GA_Active_Threads)
         Catch ex As Exception
             Update_LOG("ERROR [GA_Thread(" & my_URL & ")] [" & ex.Message & "] " & ex.StackTrace, False, "", False)
             'Decrement Active Threads Count
-            GA_Active_Threads -= 1
+            Interlocked.Decrement(GA_Active_Threads)
         End Try
     End Sub
 End Module
