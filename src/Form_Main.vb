@@ -729,35 +729,34 @@ Public Class Form_Main
 
                 If PRV_PCounter(icount).pCounterR IsNot Nothing Then
 
-                    Dim my_myCount As Integer = icount
                     ' A counter that throws counts as idle, so no other drive's sample is reused.
                     perfvalue = 0
                     perfWvalue = 0
 
                     Try
 
-                        perfvalue = PRV_PCounter(my_myCount).pCounterR.NextValue
-                        perfWvalue = PRV_PCounter(my_myCount).pCounterW.NextValue
+                        perfvalue = PRV_PCounter(icount).pCounterR.NextValue
+                        perfWvalue = PRV_PCounter(icount).pCounterW.NextValue
 
                         ' Grey arrows mean no traffic in the last sample. Coloured arrows mean
                         ' some traffic.
                         If perfvalue = 0 Then
-                            PRV_PCounter(my_myCount).pImageR.Image = Me.PB_Arrow_Left_BW.Image
+                            PRV_PCounter(icount).pImageR.Image = Me.PB_Arrow_Left_BW.Image
                         Else
-                            PRV_PCounter(my_myCount).pImageR.Image = Me.PB_Arrow_Left.Image
+                            PRV_PCounter(icount).pImageR.Image = Me.PB_Arrow_Left.Image
                         End If
 
                         If perfWvalue = 0 Then
-                            PRV_PCounter(my_myCount).pImageW.Image = Me.PB_Arrow_Right_BW.Image
+                            PRV_PCounter(icount).pImageW.Image = Me.PB_Arrow_Right_BW.Image
                         Else
-                            PRV_PCounter(my_myCount).pImageW.Image = Me.PB_Arrow_Right.Image
+                            PRV_PCounter(icount).pImageW.Image = Me.PB_Arrow_Right.Image
                         End If
 
                         ' Counters report bytes/s. Example: 5,242,880 B/s shows as "5,120 KB/s".
                         ' The first NextValue on a newly created counter returns 0, so after each
                         ' rebuild the first tick shows idle.
-                        PRV_PCounter(my_myCount).pLabelR.Text = FormatNumber(perfvalue / 1024, 0) & " KB/s"
-                        PRV_PCounter(my_myCount).pLabelW.Text = FormatNumber(perfWvalue / 1024, 0) & " KB/s"
+                        PRV_PCounter(icount).pLabelR.Text = FormatNumber(perfvalue / 1024, 0) & " KB/s"
+                        PRV_PCounter(icount).pLabelW.Text = FormatNumber(perfWvalue / 1024, 0) & " KB/s"
 
                     Catch ex As Exception
 
@@ -772,12 +771,12 @@ Public Class Form_Main
                         If perfvalue > 0 Then
 
 
-                            PRV_PCounter(my_myCount).sR_AverageCount += 1
-                            PRV_PCounter(my_myCount).sR_AverageTotal += perfvalue / 1024
-                            PRV_PCounter(my_myCount).sR_AverageSpeed = PRV_PCounter(my_myCount).sR_AverageTotal / PRV_PCounter(my_myCount).sR_AverageCount
+                            PRV_PCounter(icount).sR_AverageCount += 1
+                            PRV_PCounter(icount).sR_AverageTotal += perfvalue / 1024
+                            PRV_PCounter(icount).sR_AverageSpeed = PRV_PCounter(icount).sR_AverageTotal / PRV_PCounter(icount).sR_AverageCount
 
-                            If perfvalue > PRV_PCounter(my_myCount).sR_MaxSpeed Then
-                                PRV_PCounter(my_myCount).sR_MaxSpeed = perfvalue
+                            If perfvalue > PRV_PCounter(icount).sR_MaxSpeed Then
+                                PRV_PCounter(icount).sR_MaxSpeed = perfvalue
                             End If
 
                         End If
@@ -787,15 +786,15 @@ Public Class Form_Main
                         ' activity, or once after HDD_StatForceRefresh is set. That flag is
                         ' cleared only after every drive has been visited.
                         If Form_Stats.Visible = True And
-                           HDD_StatDrive = PRV_PCounter(my_myCount).pCounterR.InstanceName And
+                           HDD_StatDrive = PRV_PCounter(icount).pCounterR.InstanceName And
                            (perfvalue > 0 Or HDD_StatForceRefresh = True) Then
 
 
-                            Form_Stats.Label_R_SpeedMax.Text = FormatNumber(PRV_PCounter(my_myCount).sR_MaxSpeed / 1024, 0) & " KB/s"
-                            Form_Stats.Label_R_SpeedAverage.Text = FormatNumber(PRV_PCounter(my_myCount).sR_AverageSpeed, 0) & " KB/s"
+                            Form_Stats.Label_R_SpeedMax.Text = FormatNumber(PRV_PCounter(icount).sR_MaxSpeed / 1024, 0) & " KB/s"
+                            Form_Stats.Label_R_SpeedAverage.Text = FormatNumber(PRV_PCounter(icount).sR_AverageSpeed, 0) & " KB/s"
                             ' Tag holds the same average in MB/s to one decimal place. Example:
                             ' 2048 KB/s gives "2.0 MB/s".
-                            Form_Stats.Label_R_SpeedAverage.Tag = FormatNumber(PRV_PCounter(my_myCount).sR_AverageSpeed / 1024, 1) & " MB/s"
+                            Form_Stats.Label_R_SpeedAverage.Tag = FormatNumber(PRV_PCounter(icount).sR_AverageSpeed / 1024, 1) & " MB/s"
 
                         End If
 
@@ -803,7 +802,7 @@ Public Class Form_Main
 
                         Try
                             If Form_Stats.Visible = True And
-                               HDD_StatDrive = PRV_PCounter(my_myCount).pCounterR.InstanceName Then
+                               HDD_StatDrive = PRV_PCounter(icount).pCounterR.InstanceName Then
 
                                 Form_Stats.Label_R_SpeedMax.Text = "-ERROR- KB/s"
                                 Form_Stats.Label_R_SpeedAverage.Text = "-ERROR- KB/s"
@@ -819,23 +818,23 @@ Public Class Form_Main
 
                         If perfWvalue > 0 Then
 
-                            PRV_PCounter(my_myCount).sW_AverageCount += 1
-                            PRV_PCounter(my_myCount).sW_AverageTotal += perfWvalue / 1024
-                            PRV_PCounter(my_myCount).sW_AverageSpeed = PRV_PCounter(my_myCount).sW_AverageTotal / PRV_PCounter(my_myCount).sW_AverageCount
+                            PRV_PCounter(icount).sW_AverageCount += 1
+                            PRV_PCounter(icount).sW_AverageTotal += perfWvalue / 1024
+                            PRV_PCounter(icount).sW_AverageSpeed = PRV_PCounter(icount).sW_AverageTotal / PRV_PCounter(icount).sW_AverageCount
 
-                            If perfWvalue > PRV_PCounter(my_myCount).sW_MaxSpeed Then
-                                PRV_PCounter(my_myCount).sW_MaxSpeed = perfWvalue
+                            If perfWvalue > PRV_PCounter(icount).sW_MaxSpeed Then
+                                PRV_PCounter(icount).sW_MaxSpeed = perfWvalue
                             End If
 
                         End If
 
                         If Form_Stats.Visible = True And
-                           HDD_StatDrive = PRV_PCounter(my_myCount).pCounterW.InstanceName And
+                           HDD_StatDrive = PRV_PCounter(icount).pCounterW.InstanceName And
                            (perfWvalue > 0 Or HDD_StatForceRefresh = True) Then
 
-                            Form_Stats.Label_W_SpeedMax.Text = FormatNumber(PRV_PCounter(my_myCount).sW_MaxSpeed / 1024, 0) & " KB/s"
-                            Form_Stats.Label_W_SpeedAverage.Text = FormatNumber(PRV_PCounter(my_myCount).sW_AverageSpeed, 0) & " KB/s"
-                            Form_Stats.Label_W_SpeedAverage.Tag = FormatNumber(PRV_PCounter(my_myCount).sW_AverageSpeed / 1024, 1) & " MB/s"
+                            Form_Stats.Label_W_SpeedMax.Text = FormatNumber(PRV_PCounter(icount).sW_MaxSpeed / 1024, 0) & " KB/s"
+                            Form_Stats.Label_W_SpeedAverage.Text = FormatNumber(PRV_PCounter(icount).sW_AverageSpeed, 0) & " KB/s"
+                            Form_Stats.Label_W_SpeedAverage.Tag = FormatNumber(PRV_PCounter(icount).sW_AverageSpeed / 1024, 1) & " MB/s"
 
                         End If
 
@@ -843,7 +842,7 @@ Public Class Form_Main
 
                         Try
                             If Form_Stats.Visible = True And
-                               HDD_StatDrive = PRV_PCounter(my_myCount).pCounterW.InstanceName Then
+                               HDD_StatDrive = PRV_PCounter(icount).pCounterW.InstanceName Then
 
                                 Form_Stats.Label_W_SpeedMax.Text = "-ERROR- KB/s"
                                 Form_Stats.Label_W_SpeedAverage.Text = "-ERROR- KB/s"
