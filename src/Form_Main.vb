@@ -977,18 +977,18 @@ Public Class Form_Main
         Form_Stats.Show()
         Form_Stats.Location = New Point(Me.Location.X, Me.Location.Y + Me.Size.Height + 2)
 
-        For Each str_Counter As str_Counter In PRV_PCounter
+        For Each my_str As str_Counter In PRV_PCounter
 
-            If str_Counter.pCounterR IsNot Nothing AndAlso str_Counter.pDisk = HDD_StatDrive Then
+            If my_str.pCounterR IsNot Nothing AndAlso my_str.pDisk = HDD_StatDrive Then
 
                 ' Only the letter is shown, taken from "C:".
-                Form_Stats.Label_Drive.Text = "Drive: " & Microsoft.VisualBasic.Left(HDD_StatDrive, 1) & " [" & str_Counter.pDiskLabel & "]"
+                Form_Stats.Label_Drive.Text = "Drive: " & Microsoft.VisualBasic.Left(HDD_StatDrive, 1) & " [" & my_str.pDiskLabel & "]"
 
-                Form_Stats.Label_R_SpeedMax.Text = FormatNumber(str_Counter.sR_MaxSpeed / 1024, 0) & " KB/s"
-                Form_Stats.Label_R_SpeedAverage.Text = FormatNumber(str_Counter.sR_AverageSpeed, 0) & " KB/s"
+                Form_Stats.Label_R_SpeedMax.Text = FormatNumber(my_str.sR_MaxSpeed / 1024, 0) & " KB/s"
+                Form_Stats.Label_R_SpeedAverage.Text = FormatNumber(my_str.sR_AverageSpeed, 0) & " KB/s"
 
-                Form_Stats.Label_W_SpeedMax.Text = FormatNumber(str_Counter.sW_MaxSpeed / 1024, 0) & " KB/s"
-                Form_Stats.Label_W_SpeedAverage.Text = FormatNumber(str_Counter.sW_AverageSpeed, 0) & " KB/s"
+                Form_Stats.Label_W_SpeedMax.Text = FormatNumber(my_str.sW_MaxSpeed / 1024, 0) & " KB/s"
+                Form_Stats.Label_W_SpeedAverage.Text = FormatNumber(my_str.sW_AverageSpeed, 0) & " KB/s"
 
                 Exit For
 
