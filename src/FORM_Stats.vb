@@ -192,11 +192,10 @@ Public Class Form_Stats
     Private Sub Button_SaveStats_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_SaveStats.Click
         Dim Img As New Bitmap(Me.Width, Me.Height)
         Dim g As System.Drawing.Graphics = Graphics.FromImage(Img)
-        Dim MyLocation As Point = Me.Location
 
         Try
             ' Copies the screen pixels under the form, so it captures whatever is shown there.
-            g.CopyFromScreen(MyLocation, New Point(0, 0), New Size(Me.Width, Me.Height))
+            g.CopyFromScreen(Me.Location, New Point(0, 0), New Size(Me.Width, Me.Height))
         Catch ex As Exception
             Update_LOG("ERROR [Button_SaveStats_Click.CopyFromScreen()] [" & ex.Message & "]")
             Img.Dispose()
