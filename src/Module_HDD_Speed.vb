@@ -157,7 +157,7 @@ Module Module_HDD_Speed
                 fs.Flush(True)
 
                 'Calculate the percent status
-                HDD_SpeedTest_Status = Math.Floor((((cpos * 100) / HDD_SpeedTest_Size)))
+                HDD_SpeedTest_Status = Math.Floor(cpos * 100 / HDD_SpeedTest_Size)
             Loop
             HDD_SpeedTest_Type = "-" 'empty label
             fs.Close() 'Close the file
@@ -179,7 +179,7 @@ Module Module_HDD_Speed
                 If PRG_Exit Then GoTo CloseTestFile
 
                 'Calculate the percent status
-                HDD_SpeedTest_Status = Math.Floor((((fs.Position * 100) / fs.Length)))
+                HDD_SpeedTest_Status = Math.Floor(fs.Position * 100 / fs.Length)
             Loop
             HDD_SpeedTest_Type = "-" 'empty label
 ' Reached on normal completion and on PRG_Exit from either loop; every path closes the file and
